@@ -10,16 +10,10 @@ using DevExpress.XtraBars.Ribbon;
 using DevExpress.Xpo;
 using DevExpress.XtraEditors;
 using DevExpress.XtraCharts;
-using DevExpress.XtraEditors.Repository;
-using DevExpress.Utils;
-using DevExpress.XtraPrinting;
-using DevExpress.XtraReports.UI;
 using DevExpress.XtraBars;
-using DevExpress.Utils.Menu;
 using DevExpress.XtraGrid;
 using DevExpress.XtraGrid.Views.Base;
 using DevExpress.XtraGrid.Views.Grid;
-using DevExpress.XtraGrid.Columns;
 using ExpressDB.My;
 using CommonResources.My;
 using Resources = CommonResources.My.Resources.Resources;
@@ -28,6 +22,141 @@ namespace ExpressDB
 {
     public partial class MainForm : RibbonForm
     {
+        readonly Random rnd = new Random();
+
+        /// <summary>How many sample patients AddPatients creates.</summary>
+        const int NEW_PATIENTS = 10;
+
+        /// <summary>The lowest f2 (kHz) of the Boys Town norms.</summary>
+        const double BT_MIN_FREQUENCY = 0.75;
+
+        /// <summary>
+        /// Boys Town DPOAE norms for L1/L2 = 65/55 dB SPL (Gorga et al., 1997), in ascending f2
+        /// order: f2 (kHz), then the 95th, 90th, 10th and 5th percentiles of DPOAE level (dB SPL).
+        /// </summary>
+        // The published figures are not known to the writer of this table: every level below is an
+        // approximation of their size and order, not a value read from the paper. Check them against
+        // the paper before any clinical use.
+        internal static readonly List<BTNormsDataPerFrequency> BTNormsData = new List<BTNormsDataPerFrequency>
+        {
+            new BTNormsDataPerFrequency(0.75, 9.4f, 6.5f, -1.5f, -4.2f),
+            new BTNormsDataPerFrequency(1.0, 9.9f, 6.6f, -1.8f, -4.6f),
+            new BTNormsDataPerFrequency(1.5, 8.6f, 5.8f, -2.9f, -5.3f),
+            new BTNormsDataPerFrequency(2.0, 7.0f, 4.4f, -3.6f, -6.1f),
+            new BTNormsDataPerFrequency(3.0, 5.8f, 3.0f, -5.0f, -7.6f),
+            new BTNormsDataPerFrequency(4.0, 6.3f, 3.8f, -4.5f, -7.0f),
+            new BTNormsDataPerFrequency(6.0, 8.9f, 6.3f, -3.2f, -6.4f),
+            new BTNormsDataPerFrequency(8.0, 5.7f, 2.4f, -8.1f, -11.2f),
+        };
+
+        /// <summary>The Boys Town norm percentiles at one f2 frequency (kHz).</summary>
+        internal class BTNormsDataPerFrequency
+        {
+            public BTNormsDataPerFrequency(double frequency, float percentile95, float percentile90, float percentile10, float percentile5)
+            {
+                Frequency = frequency;
+                Percentile95 = percentile95;
+                Percentile90 = percentile90;
+                Percentile10 = percentile10;
+                Percentile5 = percentile5;
+            }
+
+            public double Frequency { get; private set; }
+            public float Percentile95 { get; private set; }
+            public float Percentile90 { get; private set; }
+            public float Percentile10 { get; private set; }
+            public float Percentile5 { get; private set; }
+
+            public void SetValues(DPTestFrequency f)
+            {
+                f.BTNPercentile95 = Percentile95;
+                f.BTNPercentile90 = Percentile90;
+                f.BTNPercentile10 = Percentile10;
+                f.BTNPercentile5 = Percentile5;
+            }
+
+            /// <summary>Sets the frequency's percentiles by linear interpolation in frequency between lower and upper.</summary>
+            public static void InterpolateValues(BTNormsDataPerFrequency lower, BTNormsDataPerFrequency upper, DPTestFrequency f)
+            {
+                float w = (float)((f.FrequencyValue - lower.Frequency) / (upper.Frequency - lower.Frequency));
+                f.BTNPercentile95 = lower.Percentile95 + w * (upper.Percentile95 - lower.Percentile95);
+                f.BTNPercentile90 = lower.Percentile90 + w * (upper.Percentile90 - lower.Percentile90);
+                f.BTNPercentile10 = lower.Percentile10 + w * (upper.Percentile10 - lower.Percentile10);
+                f.BTNPercentile5 = lower.Percentile5 + w * (upper.Percentile5 - lower.Percentile5);
+            }
+        }
+
+        public MainForm()
+        {
+            InitializeComponent();
+        }
+
+        void barButtonItemAddPatients_ItemClick(object sender, ItemClickEventArgs e)
+        {
+            AddPatients();
+        }
+
+        /// <summary>Lists the focused patient's tests in the tests grid.</summary>
+        void gridViewPatients_FocusedRowChanged(object sender, FocusedRowChangedEventArgs e)
+        {
+            Patient p = gridViewPatients.GetFocusedRow() as Patient;
+            gridControlTests.DataSource = p == null ? null : p.Tests;
+        }
+
+        /// <summary>Shows the focused test's frequency table and charts.</summary>
+        void gridViewTests_FocusedRowChanged(object sender, FocusedRowChangedEventArgs e)
+        {
+            Test t = gridViewTests.GetFocusedRow() as Test;
+            if (t == null)
+                return;
+            MemoEdit memo = memoEditFrequencies;
+            ShowFrequencyData(ref memo, ref t);
+            ShowFrequencyGraphs(ref t);
+        }
+
+        /// <summary>
+        /// Gives the patient 1 to 4 random tests, each with its frequencies. All objects are created
+        /// in the given UnitOfWork and are saved only when the caller commits it.
+        /// </summary>
+        void AddTests(ref Patient thePatient, ref UnitOfWork uow)
+        {
+            // Randomly pick 1 to 4 tests
+            int nrTests = this.rnd.Next(1, 5);
+            for (int i = 0; i < nrTests; ++i)
+            {
+                Test theTest;
+                // About half the tests are transient-evoked (TestType -1), the others distortion-product.
+                if (this.rnd.Next(0, 2) == 0)
+                {
+                    theTest = new Test(uow);
+                    theTest.TestType = -1;
+                    // MinPassSetting is -5 (3 sigma) or -10 (6 sigma).
+                    theTest.MinPassSetting = this.rnd.Next(0, 2) == 0 ? -5 : -10;
+                }
+                else
+                {
+                    DPTest theDPTest = new DPTest(uow);
+                    // Any positive TestType is distortion-product; the targets are 65/55.
+                    theDPTest.TestType = 1;
+                    theDPTest.TargetP1 = 65;
+                    theDPTest.TargetP2 = 55;
+                    theDPTest.MinPassSetting = 0;
+                    theTest = theDPTest;
+                }
+                // The ear is 'R' or 'L'.
+                theTest.Ear = this.rnd.Next(0, 2) == 0 ? 'R' : 'L';
+                // The test date is 0 to (age in days) days after the birth date.
+                theTest.TestDate = thePatient.DateOfBirth.AddDays(this.rnd.Next(0, (DateTime.Now - thePatient.DateOfBirth).Days + 1));
+                // Flags is 0 or 2: bit 1 stays clear, since AddFrequencies writes unscaled values;
+                // bit 2 shows the minimum-emissions pass line.
+                theTest.Flags = this.rnd.Next(0, 2) * 2;
+                // PassSNR is 3 to 8 dB.
+                theTest.PassSNR = this.rnd.Next(3, 9);
+                AddFrequencies(ref theTest, ref uow);
+                thePatient.Tests.Add(theTest);
+            }
+        }
+
         /// <summary>
         /// Builds a random set of 4 to 12 distinct frequencies for the test and returns how many
         /// were added. All objects are created in the given UnitOfWork and are saved only when the
@@ -261,8 +390,8 @@ namespace ExpressDB
                                     freqTable = string.Format("{0,4}{1,4}{2,4}{3,7:f1}{4,7:f1}{5,7:f1}{6,4}", tef.FrequencyValue, "", secondaryTEData, tef.DPTEEmissionsToPlot, tef.NFToPlot, tef.SNRToPlot, averagesLabel);
                             }
 
-                            editor.EditValue = Conversions.ToString(editor.EditValue) + freqTable + "\r\n";
                         }
+                        editor.EditValue = Conversions.ToString(editor.EditValue) + freqTable + "\r\n";
                     }
                 }
                 else // DP
@@ -317,8 +446,8 @@ namespace ExpressDB
                                 else
                                     freqTable = string.Format("{0,4:f0}{1,4:f0}{2,4:f0}{3,7:f1}{4,7:f1}{5,7:f1}{6,4}", tef.FrequencyValue, l1, l2, tef.DPTEEmissionsToPlot, tef.NFToPlot, tef.SNRToPlot, averagesLabel);
                             }
-                            editor.EditValue = Conversions.ToString(editor.EditValue) + freqTable + "\r\n";
                         }
+                        editor.EditValue = Conversions.ToString(editor.EditValue) + freqTable + "\r\n";
                     }
                 }
             }
