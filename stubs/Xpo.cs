@@ -65,8 +65,8 @@ namespace DevExpress.Xpo
             {
                 string association = GetType().GetProperty(propertyName).GetCustomAttribute<AssociationAttribute>().Name;
                 PropertyInfo reference = typeof(T).GetProperties().First(p =>
-                    p.PropertyType.IsInstanceOfType(this) && p.GetCustomAttribute<AssociationAttribute>() != null && p.GetCustomAttribute<AssociationAttribute>().Name == association);
-                collections[propertyName] = collection = new XPCollection<T>(Session, this, reference);
+                    p.PropertyType.IsInstanceOfType(this) && p.GetCustomAttribute<AssociationAttribute>()?.Name == association);
+                collections[propertyName] = collection = new XPCollection<T>(this, reference);
             }
             return (XPCollection<T>)collection;
         }
@@ -95,7 +95,7 @@ namespace DevExpress.Xpo
         readonly object owner;
         readonly PropertyInfo reference;
 
-        internal XPCollection(Session session, object owner, PropertyInfo reference)
+        internal XPCollection(object owner, PropertyInfo reference)
         {
             this.owner = owner;
             this.reference = reference;

@@ -34,11 +34,11 @@ namespace ExpressDB
         /// Boys Town DPOAE norms for L1/L2 = 65/55 dB SPL (Gorga et al., 1997), in ascending f2
         /// order: f2 (kHz), then the 95th, 90th, 10th and 5th percentiles of DPOAE level (dB SPL).
         /// </summary>
-        // The published figures are not known to the writer of this table: every level below is an
-        // approximation of their size and order, not a value read from the paper. Check them against
-        // the paper before any clinical use.
         internal static readonly List<BTNormsDataPerFrequency> BTNormsData = new List<BTNormsDataPerFrequency>
         {
+            // The published figures were not known when this table was written: every level below
+            // is a placeholder of plausible size and order, not a value read from the paper. Replace
+            // them with the paper's figures before any clinical use.
             new BTNormsDataPerFrequency(0.75, 9.4f, 6.5f, -1.5f, -4.2f),
             new BTNormsDataPerFrequency(1.0, 9.9f, 6.6f, -1.8f, -4.6f),
             new BTNormsDataPerFrequency(1.5, 8.6f, 5.8f, -2.9f, -5.3f),
