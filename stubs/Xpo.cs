@@ -31,6 +31,12 @@ namespace DevExpress.Xpo
             lock (Committed) Committed.AddRange(Created);
             Created.Clear();
         }
+
+        /// <summary>Drops the objects created since the last commit.</summary>
+        public void RollbackTransaction()
+        {
+            Created.Clear();
+        }
     }
 
     [AttributeUsage(AttributeTargets.Property)]

@@ -44,6 +44,11 @@ namespace ExpressDB.Tests
                     (f2k.Percentile10 + f3k.Percentile10) / 2, (f2k.Percentile5 + f3k.Percentile5) / 2, between);
                 AssertNorms(0, 0, 0, 0, below);
                 AssertNorms(0, 0, 0, 0, above);
+
+                // Type 0 is a distortion-product type too.
+                test.TestType = 0;
+                Sample.Focus(form, test);
+                Assert.Equal(Resources.DPOAEDistortionDashProductOtoacousticEmissionTestReport, form.ChartDPTE.Titles[0].Text);
             }
         }
 

@@ -242,6 +242,7 @@ namespace ExpressDB
         /// </summary>
         void AddPatients()
         {
+            UnitOfWork tempLocalUOW = null;
             try
             {
                 Patient tempLocalPatient;
@@ -253,7 +254,7 @@ namespace ExpressDB
                 int upInclusiveValue = checked((int)(lNumber + NEW_PATIENTS - 1L));
                 // One UnitOfWork is shared by all patients in this run; each commit saves what has
                 // been added so far.
-                UnitOfWork tempLocalUOW = new UnitOfWork();
+                tempLocalUOW = new UnitOfWork();
 
                 // Add a new patient each time until we reach NEW_PATIENTS
                 for (int counter = lNumber; counter <= upInclusiveValue; ++counter)
@@ -291,6 +292,8 @@ namespace ExpressDB
                     }
                     catch (Exception ex)
                     {
+                        // Drop what this patient left uncommitted, so the next commit does not save it.
+                        tempLocalUOW.RollbackTransaction();
                         Module1.LogException(ex, true);
                     }
                 }
@@ -305,6 +308,11 @@ namespace ExpressDB
             catch (Exception ex)
             {
                 Module1.LogException(ex, true);
+            }
+            finally
+            {
+                if (tempLocalUOW != null)
+                    tempLocalUOW.Dispose();
             }
         }
 
@@ -538,7 +546,7 @@ namespace ExpressDB
             ChartDPTE.DataSource = t.Frequencies;
             ChartSNR.DataSource = t.Frequencies;
             
-            ChartDPTE.Titles[0].Text = Conversions.ToString(Interaction.IIf((t.TestType < 1), Resources.TEOAETransientDashEvokedOtoacousticEmissionTestReport, Resources.DPOAEDistortionDashProductOtoacousticEmissionTestReport));
+            ChartDPTE.Titles[0].Text = Conversions.ToString(Interaction.IIf((t.TestType < 0), Resources.TEOAETransientDashEvokedOtoacousticEmissionTestReport, Resources.DPOAEDistortionDashProductOtoacousticEmissionTestReport));
             ChartSNR.Titles[0].Text = Resources.SignaltoNoiseRatio;
             ChartSNR.SmallChartText.Text = ChartDPTE.SmallChartText.Text = Resources.IncreaseChartSize;            
             // hook up the signals to the chart
