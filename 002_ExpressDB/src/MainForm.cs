@@ -109,16 +109,15 @@ namespace ExpressDB
             Test t = gridViewTests.GetFocusedRow() as Test;
             if (t == null)
                 return;
-            MemoEdit memo = memoEditFrequencies;
-            ShowFrequencyData(ref memo, ref t);
-            ShowFrequencyGraphs(ref t);
+            ShowFrequencyData(memoEditFrequencies, t);
+            ShowFrequencyGraphs(t);
         }
 
         /// <summary>
         /// Gives the patient 1 to 4 random tests, each with its frequencies. All objects are created
         /// in the given UnitOfWork and are saved only when the caller commits it.
         /// </summary>
-        void AddTests(ref Patient thePatient, ref UnitOfWork uow)
+        void AddTests(Patient thePatient, UnitOfWork uow)
         {
             // Randomly pick 1 to 4 tests
             int nrTests = this.rnd.Next(1, 5);
@@ -152,7 +151,7 @@ namespace ExpressDB
                 theTest.Flags = this.rnd.Next(0, 2) * 2;
                 // PassSNR is 3 to 8 dB.
                 theTest.PassSNR = this.rnd.Next(3, 9);
-                AddFrequencies(ref theTest, ref uow);
+                AddFrequencies(theTest, uow);
                 thePatient.Tests.Add(theTest);
             }
         }
@@ -162,7 +161,7 @@ namespace ExpressDB
         /// were added. All objects are created in the given UnitOfWork and are saved only when the
         /// caller commits it.
         /// </summary>
-        short AddFrequencies(ref Test theTest, ref UnitOfWork uow)
+        short AddFrequencies(Test theTest, UnitOfWork uow)
         {
             // Randomly pick a number of frequencies
             short nrFrequencies = checked((short)this.rnd.Next(4, 13));
@@ -286,7 +285,7 @@ namespace ExpressDB
                         else if (pDoc < 0.7) tempLocalPatient.Doctor = "Physician2";
                         else if (pDoc < 0.9) tempLocalPatient.Doctor = "Physician3";
                         // Add the tests for this patient
-                        AddTests(ref tempLocalPatient, ref tempLocalUOW);
+                        AddTests(tempLocalPatient, tempLocalUOW);
                         // commit the transaction, hence the changes, to the database
                         tempLocalUOW.CommitTransaction();
                     }
@@ -320,7 +319,7 @@ namespace ExpressDB
         /// Writes a fixed-width text listing of the test's frequencies into the editor, replacing
         /// its previous content.
         /// </summary>
-        void ShowFrequencyData(ref MemoEdit editor, ref Test t)
+        void ShowFrequencyData(MemoEdit editor, Test t)
         {
             editor.EditValue = string.Empty;
             editor.EditValue = "";
@@ -536,7 +535,7 @@ namespace ExpressDB
         /// colours the emission series by ear. A test without frequencies leaves the charts
         /// unchanged.
         /// </summary>
-        void ShowFrequencyGraphs(ref Test t)
+        void ShowFrequencyGraphs(Test t)
         {
             if (t.Frequencies.Count == 0)
                 return;
@@ -588,8 +587,7 @@ namespace ExpressDB
             else
             {
                 var btNormsToPlot = new BindingList<DPTestFrequency>();
-                var dpTest = t.Frequencies;
-                ComputeBTValues(ref dpTest, ref btNormsToPlot);
+                ComputeBTValues(t.Frequencies, btNormsToPlot);
                 if (btNormsToPlot.Count > 0)
                 {
                     Series BTHighSeries = ChartDPTE.Series["BTHigh"];
@@ -640,7 +638,7 @@ namespace ExpressDB
         /// Fills FreqList with the test's frequency objects, setting their percentile norm values
         /// in place. The list stays empty unless the test is DP with target levels 65/55.
         /// </summary>
-        public static void ComputeBTValues(ref XPCollection<Frequency> collection, ref BindingList<DPTestFrequency> FreqList)
+        public static void ComputeBTValues(XPCollection<Frequency> collection, BindingList<DPTestFrequency> FreqList)
         {
             FreqList.Clear();
             if (collection.Count == 0)
