@@ -164,7 +164,7 @@ namespace ExpressDB
         short AddFrequencies(Test theTest, UnitOfWork uow)
         {
             // Randomly pick a number of frequencies
-            short nrFrequencies = checked((short)this.rnd.Next(4, 13));
+            short nrFrequencies = (short)this.rnd.Next(4, 13);
 
             // The candidates are in ascending order. The kept frequencies therefore come out
             // ascending as well, because the list keys keep the original indexes.
@@ -177,12 +177,12 @@ namespace ExpressDB
             // The key is the candidate's index, so sorting by key keeps ascending frequency order
             // after removals.
             for (int iFreq = 0; iFreq <= Information.UBound(AllFrequencies); ++iFreq)
-                DPTEFreq.Add(checked((short)iFreq), AllFrequencies[iFreq]);
+                DPTEFreq.Add((short)iFreq, AllFrequencies[iFreq]);
             // select the frequencies samples
             for (int i = 0; i <= Information.UBound(AllFrequencies) - nrFrequencies; ++i)
             {
                 // remove a frequency at random
-                short iFreq = checked((short)this.rnd.Next(0, DPTEFreq.Count));
+                int iFreq = this.rnd.Next(0, DPTEFreq.Count);
                 // The index is drawn from the current count, so it always hits an existing entry.
                 // The loop runs 21 - nrFrequencies times. For example, with 7 wanted, i goes from
                 // 0 to 13, removing 14 entries and leaving 7.
@@ -204,7 +204,7 @@ namespace ExpressDB
                     TETestFrequency theTETestFreq = new TETestFrequency(uow);
 
                     // TEPeak is in the range 40 to 59.
-                    theTETestFreq.TEPeak = checked((short)this.rnd.Next(40, 60));
+                    theTETestFreq.TEPeak = (short)this.rnd.Next(40, 60);
                     theFreq = theTETestFreq;
                 }
                 else
@@ -212,8 +212,8 @@ namespace ExpressDB
                     DPTestFrequency theDPTestFreq = new DPTestFrequency(uow);
 
                     // P1 and P2 are each in the range 30 to 69, drawn independently.
-                    theDPTestFreq.P1 = checked((short)this.rnd.Next(30, 70));
-                    theDPTestFreq.P2 = checked((short)this.rnd.Next(30, 70));
+                    theDPTestFreq.P1 = (short)this.rnd.Next(30, 70);
+                    theDPTestFreq.P2 = (short)this.rnd.Next(30, 70);
                     theFreq = theDPTestFreq;
                 }
                 // Keys[i] is the i-th remaining original index, so frequencies are added in
@@ -224,7 +224,7 @@ namespace ExpressDB
                 theFreq.DPTEEmissions = this.rnd.Next(2, 28);
                 // NF is chosen so that emissions - NF equals the SNR. It can go negative, for
                 // example 10 - 25 = -15.
-                theFreq.NF = checked(theFreq.DPTEEmissions - theFreq.SNR);
+                theFreq.NF = theFreq.DPTEEmissions - theFreq.SNR;
                 p = this.rnd.NextDouble();
                 // About 50% of frequencies get 'P', 40% get 'R' and 10% get a blank result.
                 if (p < 0.5) theFreq.Result = 'P';
@@ -249,14 +249,12 @@ namespace ExpressDB
                 // The start number 0 to 29 becomes the name suffix. This lowers the chance that
                 // repeated runs produce the same names.
                 int lNumber = this.rnd.Next(0, 30);
-                // The bound is inclusive, so the loop runs exactly NEW_PATIENTS times.
-                int upInclusiveValue = checked((int)(lNumber + NEW_PATIENTS - 1L));
                 // One UnitOfWork is shared by all patients in this run; each commit saves what has
                 // been added so far.
                 tempLocalUOW = new UnitOfWork();
 
                 // Add a new patient each time until we reach NEW_PATIENTS
-                for (int counter = lNumber; counter <= upInclusiveValue; ++counter)
+                for (int counter = lNumber; counter <= lNumber + NEW_PATIENTS - 1; ++counter)
                 {
                     try
                     {
@@ -321,7 +319,6 @@ namespace ExpressDB
         /// </summary>
         void ShowFrequencyData(MemoEdit editor, Test t)
         {
-            editor.EditValue = string.Empty;
             editor.EditValue = "";
             editor.EditValue = Conversions.ToString(editor.EditValue) + "\r\n" + Resources.TestDateAndTime + ": " + "\r\n" + "\r\n" + Conversions.ToString(t.TestDate) + "\r\n";
             if (t.Frequencies.Count == 0)
@@ -545,7 +542,7 @@ namespace ExpressDB
             ChartDPTE.DataSource = t.Frequencies;
             ChartSNR.DataSource = t.Frequencies;
             
-            ChartDPTE.Titles[0].Text = Conversions.ToString(Interaction.IIf((t.TestType < 0), Resources.TEOAETransientDashEvokedOtoacousticEmissionTestReport, Resources.DPOAEDistortionDashProductOtoacousticEmissionTestReport));
+            ChartDPTE.Titles[0].Text = t.TestType < 0 ? Resources.TEOAETransientDashEvokedOtoacousticEmissionTestReport : Resources.DPOAEDistortionDashProductOtoacousticEmissionTestReport;
             ChartSNR.Titles[0].Text = Resources.SignaltoNoiseRatio;
             ChartSNR.SmallChartText.Text = ChartDPTE.SmallChartText.Text = Resources.IncreaseChartSize;            
             // hook up the signals to the chart
