@@ -241,56 +241,56 @@ namespace ExpressDB
         /// </summary>
         void AddPatients()
         {
-            UnitOfWork tempLocalUOW = null;
+            UnitOfWork uow = null;
             try
             {
-                Patient tempLocalPatient;
+                Patient thePatient;
                 string patientName;
                 // The start number 0 to 29 becomes the name suffix. This lowers the chance that
                 // repeated runs produce the same names.
-                int lNumber = this.rnd.Next(0, 30);
+                int startNumber = this.rnd.Next(0, 30);
                 // One UnitOfWork is shared by all patients in this run; each commit saves what has
                 // been added so far.
-                tempLocalUOW = new UnitOfWork();
+                uow = new UnitOfWork();
 
                 // Add a new patient each time until we reach NEW_PATIENTS
-                for (int counter = lNumber; counter <= lNumber + NEW_PATIENTS - 1; ++counter)
+                for (int counter = startNumber; counter <= startNumber + NEW_PATIENTS - 1; ++counter)
                 {
                     try
                     {
-                        tempLocalPatient = new Patient(tempLocalUOW);
+                        thePatient = new Patient(uow);
 
                         // generate a unique last and first names by appending a number to the base names
                         patientName = Strings.ChrW(this.rnd.Next(0, 24) + 97).ToString() + Strings.ChrW(this.rnd.Next(0, 24) + 97).ToString() + Strings.ChrW(this.rnd.Next(0, 24) + 97).ToString();
                         // The counter is padded to 3 digits, for example 7 becomes "007", giving
                         // "Last1abc007".
-                        tempLocalPatient.LastName = "Last1" + patientName + counter.ToString().PadLeft(3, '0');
-                        tempLocalPatient.FirstName = "First" + patientName + counter.ToString().PadLeft(3, '0');
+                        thePatient.LastName = "Last1" + patientName + counter.ToString().PadLeft(3, '0');
+                        thePatient.FirstName = "First" + patientName + counter.ToString().PadLeft(3, '0');
 
                         // The ID is last name + first name, for example "Last1abc007Firstabc007"
                         // (22 characters). It is cut to 30 characters when longer.
-                        string patientID = tempLocalPatient.LastName + tempLocalPatient.FirstName;
+                        string patientID = thePatient.LastName + thePatient.FirstName;
                         if (patientID.Length > 30)
                             patientID = patientID.Substring(0, 30);
-                        tempLocalPatient.PatientID = patientID;
+                        thePatient.PatientID = patientID;
                         // The birth date is 201 to 300 days before now.
-                        tempLocalPatient.DateOfBirth = DateTime.Now.AddDays(this.rnd.Next(-300, -200));
+                        thePatient.DateOfBirth = DateTime.Now.AddDays(this.rnd.Next(-300, -200));
                         // doctor
                         double pDoc = this.rnd.NextDouble();
                         // Physician1 about 30%, Physician2 40%, Physician3 20%. About 10% of
                         // patients keep no doctor.
-                        if (pDoc < 0.3) tempLocalPatient.Doctor = "Physician1";
-                        else if (pDoc < 0.7) tempLocalPatient.Doctor = "Physician2";
-                        else if (pDoc < 0.9) tempLocalPatient.Doctor = "Physician3";
+                        if (pDoc < 0.3) thePatient.Doctor = "Physician1";
+                        else if (pDoc < 0.7) thePatient.Doctor = "Physician2";
+                        else if (pDoc < 0.9) thePatient.Doctor = "Physician3";
                         // Add the tests for this patient
-                        AddTests(tempLocalPatient, tempLocalUOW);
+                        AddTests(thePatient, uow);
                         // commit the transaction, hence the changes, to the database
-                        tempLocalUOW.CommitTransaction();
+                        uow.CommitTransaction();
                     }
                     catch (Exception ex)
                     {
                         // Drop what this patient left uncommitted, so the next commit does not save it.
-                        tempLocalUOW.RollbackTransaction();
+                        uow.RollbackTransaction();
                         Module1.LogException(ex, true);
                     }
                 }
@@ -308,8 +308,8 @@ namespace ExpressDB
             }
             finally
             {
-                if (tempLocalUOW != null)
-                    tempLocalUOW.Dispose();
+                if (uow != null)
+                    uow.Dispose();
             }
         }
 
@@ -331,14 +331,14 @@ namespace ExpressDB
                 t.SetValuesToDisplay();
                 // Flag bit 1 marks values stored scaled by 256. These are divided back and printed
                 // with one decimal.
-                bool isDPOAE = (t.Flags & 1) != 0;
+                bool isScaled = (t.Flags & 1) != 0;
                 // Header for test result listing
                 string freqTable;
                 // A negative TestType means transient-evoked; any other value is listed as
                 // distortion-product.
                 if (t.TestType < 0) // TEOAE
                 {
-                    if (isDPOAE)
+                    if (isScaled)
                         freqTable = string.Format("{0,4}{1,8}{2,7}{3,7}{4,7}", "  F", "  L", "   TE", "   NF", "  SNR");
                     else
                         freqTable = "  F       L    TE   NF   SNR ";
@@ -354,7 +354,7 @@ namespace ExpressDB
                             if (i == 0)
                             {
                                 // With the scaled flag, TEPeak 12800 gives 12800 / 256 = 50.
-                                double TEAmp = isDPOAE ? tef.TEPeak / 256.0 : tef.TEPeak;
+                                double TEAmp = isScaled ? tef.TEPeak / 256.0 : tef.TEPeak;
                                 // The peak is printed only on the first row; later rows leave that
                                 // column blank.
                                 secondaryTEData = string.Format("{0:f0}", TEAmp);
@@ -384,9 +384,9 @@ namespace ExpressDB
                                 // Frequencies under 10 are printed with one decimal, for example
                                 // "2.8". 10 and 12 print without a decimal so they stay within the
                                 // 4-character column.
-                                if (!isDPOAE & tef.FrequencyValue < 10.0)
+                                if (!isScaled & tef.FrequencyValue < 10.0)
                                     freqTable = string.Format("{0,4:f1}{1,4}{2,4}{3,5}{4,5}{5,5}{6,4}", tef.FrequencyValue, "", secondaryTEData, tef.DPTEEmissionsToPlot, tef.NFToPlot, tef.SNR, averagesLabel);
-                                else if (!isDPOAE)
+                                else if (!isScaled)
                                     freqTable = string.Format("{0,4}{1,4}{2,4}{3,5}{4,5}{5,5}{6,4}", tef.FrequencyValue, "", secondaryTEData, tef.DPTEEmissionsToPlot, tef.NFToPlot, tef.SNR, averagesLabel);
                                 else if (tef.FrequencyValue < 10.0)
                                     freqTable = string.Format("{0,4:f1}{1,4}{2,4}{3,7:f1}{4,7:f1}{5,7:f1}{6,4}", tef.FrequencyValue, "", secondaryTEData, tef.DPTEEmissionsToPlot, tef.NFToPlot, tef.SNRToPlot, averagesLabel);
@@ -402,7 +402,7 @@ namespace ExpressDB
                 {
                     // The header widths match the row formats below: 5-wide value columns
                     // unscaled, 7-wide scaled.
-                    freqTable = isDPOAE ? string.Format("{0,4}{1,4}{2,4}{3,7}{4,7}{5,7}", "  F2", "  L1", "  L2", "   DP", "   NF", "  SNR") : "  F2  L1  L2   DP   NF   SNR ";
+                    freqTable = isScaled ? string.Format("{0,4}{1,4}{2,4}{3,7}{4,7}{5,7}", "  F2", "  L1", "  L2", "   DP", "   NF", "  SNR") : "  F2  L1  L2   DP   NF   SNR ";
                     editor.EditValue = Conversions.ToString(editor.EditValue) + "\r\n" + freqTable + "\r\n" + "\r\n";
                     
                     // MAIN DATA
@@ -416,34 +416,34 @@ namespace ExpressDB
                         {
                             string averagesLabel = Module1.GetLocalizedOutcome(tef);
                             float l1 = 0f, l2 = 0f;
-                            if (isDPOAE)
+                            if (isScaled)
                             {
                                 // Scaled levels are divided by 256, for example 16640 / 256 = 65.
                                 l1 = (float)(tef.P1 / 256.0);
                                 l2 = (float)(tef.P2 / 256.0);
                             }
-                            if (!isDPOAE & tef.FrequencyValue < 10.0)
+                            if (!isScaled & tef.FrequencyValue < 10.0)
                             {
                                 if (tef.PercentBlockAccept <= 0)
                                     freqTable = string.Format("{0,4:f1}  -------------------------", tef.FrequencyValue);
                                 else
                                     freqTable = string.Format("{0,4:f1}{1,4}{2,4}{3,5}{4,5}{5,5}{6,4}", tef.FrequencyValue, tef.P1, tef.P2, tef.DPTEEmissionsToPlot, tef.NFToPlot, tef.SNR, averagesLabel);
                             }
-                            else if (!isDPOAE)
+                            else if (!isScaled)
                             {
                                 if (tef.PercentBlockAccept <= 0)
                                     freqTable = string.Format("{0,4:f1}  -------------------------", tef.FrequencyValue);
                                 else
                                     freqTable = string.Format("{0,4:f0}{1,4}{2,4}{3,5}{4,5}{5,5}{6,4}", tef.FrequencyValue, tef.P1, tef.P2, tef.DPTEEmissionsToPlot, tef.NFToPlot, tef.SNR, averagesLabel);
                             }
-                            else if (isDPOAE & tef.FrequencyValue < 10.0)
+                            else if (isScaled & tef.FrequencyValue < 10.0)
                             {
                                 if (tef.PercentBlockAccept <= 0)
                                     freqTable = string.Format("{0,4:f1}  -------------------------------", tef.FrequencyValue);
                                 else
                                     freqTable = string.Format("{0,4:f1}{1,4:f0}{2,4:f0}{3,7:f1}{4,7:f1}{5,7:f1}{6,4}", tef.FrequencyValue, l1, l2, tef.DPTEEmissionsToPlot, tef.NFToPlot, tef.SNRToPlot, averagesLabel);
                             }
-                            else if (isDPOAE)
+                            else if (isScaled)
                             {
                                 if (tef.PercentBlockAccept <= 0)
                                     freqTable = string.Format("{0,4:f1}  -------------------------------", tef.FrequencyValue);
